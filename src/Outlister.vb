@@ -82,8 +82,8 @@ Public Class Outlister
         ' single occurrences on a collection sorted by start. The expanded collection has no
         ' dependable end, which is why the loop stops itself.
         olItems.IncludeRecurrences = True
-        ' "ddddd" is the short date in the current locale.
-        Dim filter As String = Format(startingDate, "ddddd")
+        ' The short date in the current culture, as Outlook reads it in a filter.
+        Dim filter As String = startingDate.ToShortDateString()
         filter = "[Start] >= """ & filter & " 00:00 AM"" AND " & "[End] > """ & filter & " 00:00 AM"""
         listbox.Items.Clear()
         listbox.Refresh()
@@ -203,9 +203,8 @@ next_record:
                     ' New and delete files from MFD and SD share one local path. Each one is read
                     ' right after its copy, before the next copy overwrites it.
                     Dev.CopyFileFromDevice(sAppPath & "\Outlister_Navi\outlister_events_new.csv", mfdfolder & "\Outlister\outlister_events_new.csv", True)
-                    ' Lines are split on CR only, so the LF of a CRLF stays at the start of the
-                    ' following line.
-                    newzeilen = System.IO.File.ReadAllText(sAppPath & "\Outlister_Navi\outlister_events_new.csv", System.Text.Encoding.Default).Split(vbCr)
+                    ' Lines end in CRLF, CR or LF.
+                    newzeilen = System.IO.File.ReadAllLines(sAppPath & "\Outlister_Navi\outlister_events_new.csv", System.Text.Encoding.Default)
                     If Meldung = vbYes Then
                         If UBound(newzeilen) > -1 Then
                             termineneu()
@@ -221,7 +220,7 @@ next_record:
                 End If
                 If Dev.DeviceFileExists(mfdfolder & "\Outlister\outlister_events_delete.csv") Then
                     Dev.CopyFileFromDevice(sAppPath & "\Outlister_Navi\outlister_events_delete.csv", mfdfolder & "\Outlister\outlister_events_delete.csv", True)
-                    loeschzeilen = System.IO.File.ReadAllText(sAppPath & "\Outlister_Navi\outlister_events_delete.csv", System.Text.Encoding.Default).Split(vbCr)
+                    loeschzeilen = System.IO.File.ReadAllLines(sAppPath & "\Outlister_Navi\outlister_events_delete.csv", System.Text.Encoding.Default)
                     If Meldung = vbYes Then
                         If UBound(loeschzeilen) > -1 Then
                             termineloeschen()
@@ -241,7 +240,7 @@ next_record:
                 CheckBox4.Checked = True
                 If Dev.DeviceFileExists(sdfolder & "\Outlister\outlister_events_new.csv") Then
                     Dev.CopyFileFromDevice(sAppPath & "\Outlister_Navi\outlister_events_new.csv", sdfolder & "\Outlister\outlister_events_new.csv", True)
-                    newzeilen = System.IO.File.ReadAllText(sAppPath & "\Outlister_Navi\outlister_events_new.csv", System.Text.Encoding.Default).Split(vbCr)
+                    newzeilen = System.IO.File.ReadAllLines(sAppPath & "\Outlister_Navi\outlister_events_new.csv", System.Text.Encoding.Default)
                     If Meldung = vbYes Then
                         If UBound(newzeilen) > -1 Then
                             termineneu()
@@ -254,7 +253,7 @@ next_record:
                 End If
                 If Dev.DeviceFileExists(sdfolder & "\Outlister\outlister_events_delete.csv") Then
                     Dev.CopyFileFromDevice(sAppPath & "\Outlister_Navi\outlister_events_delete.csv", sdfolder & "\Outlister\outlister_events_delete.csv", True)
-                    loeschzeilen = System.IO.File.ReadAllText(sAppPath & "\Outlister_Navi\outlister_events_delete.csv", System.Text.Encoding.Default).Split(vbCr)
+                    loeschzeilen = System.IO.File.ReadAllLines(sAppPath & "\Outlister_Navi\outlister_events_delete.csv", System.Text.Encoding.Default)
                     If Meldung = vbYes Then
                         If UBound(loeschzeilen) > -1 Then
                             termineloeschen()
