@@ -40,7 +40,6 @@ Namespace OpenNETCF.Desktop.Communication
         End Sub
 
         Public Sub DeleteDeviceFile(ByVal FileName As String)
-            If Not File.Exists(OnDevice(FileName)) Then Throw New FileNotFoundException("Not on the device", FileName)
             File.Delete(OnDevice(FileName))
         End Sub
 
