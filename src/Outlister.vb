@@ -273,6 +273,7 @@ next_record:
             If Dev.DeviceFileExists(sdfolder & "\Outlister\outlister.mscr") Then
                 CheckBox5.Checked = False
             End If
+            Dev.Disconnect()
         Else
             MsgBox("Gerät nicht angeschlossen", vbExclamation, "Achtung!")
         End If
