@@ -55,12 +55,7 @@ Public Class Outlister
     End Sub
 
     Public Sub outlooktermine()
-        Dim dt1 As Date
-        Dim dt2 As Date
-        Dim x As Integer
-        dt1 = dtPFrom.Value
-        dt2 = dtPTo.Value
-        x = AppointmentsAtDay(dt1, dt2)
+        AppointmentsAtDay(dtPFrom.Value, dtPTo.Value)
     End Sub
 
     ''' <summary>
@@ -69,7 +64,6 @@ Public Class Outlister
     ''' </summary>
     Public Function AppointmentsAtDay(ByVal startingDate As System.DateTime, ByVal endingDate As System.DateTime)
         Cursor.Current = Cursors.WaitCursor
-        Dim res As Outlook.Items
         Dim x As Long
         x = 0
         Dim myOlApp As Object = CreateObject("Outlook.Application")
@@ -179,7 +173,6 @@ next_record:
         Dim Dev As New RAPI
         If Dev.DevicePresent Then
             Dev.Connect()
-            Dim dateiinhalt As String
             CheckBox3.Checked = False
             CheckBox4.Checked = False
             ' Defaults for a connected device. Each folder that already holds an events file is
@@ -354,7 +347,6 @@ next_record:
     End Sub
 
     Private Sub activesync_copy()
-        Dim xitem As Object
         Dim theFiles As Object
         Dim theFolder As Object
         Dim fileSystem As Object
@@ -609,10 +601,8 @@ next_record:
         Return ""
     End Function
     Public Function StrName(ByVal Strasse As String) As String
-        Dim iLen As Integer
         Dim iPos As Integer
         iPos = PosHsNrInStrasse(Strasse)
-        iLen = Len(Strasse)
         If iPos > 0 Then
             ' For "Hauptstraße 12a": Left(s, 12), trimmed, gives "Hauptstraße".
             Return Trim(Strings.Left(Strasse, iPos - 1))
