@@ -109,7 +109,6 @@ Public Class Outlister
                             sKategory = ""
                         End If
                         listbox.Items.Add(String.Format("{0} - {1} :{2} {3}", .Start, .End, sKategory, .Subject))
-                        Dim zeile As String
                         ' CR and LF each become "##", so a CRLF turns into "####" and each record
                         ' stays on one CSV line.
                         Dim body As String = Replace(Replace(.Body, vbCr, "##"), vbLf, "##")
