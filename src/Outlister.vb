@@ -179,14 +179,14 @@ next_record:
             CheckBox5.Checked = True
             CheckBox6.Checked = False
             CheckBox7.Checked = True
-            Dim Meldung As String
+            Dim Meldung As MsgBoxResult
             If Dev.DeviceFileExists(mfdfolder & "\Outlister\outlister_events_new.csv") Or Dev.DeviceFileExists(mfdfolder & "\Outlister\outlister_events_delete.csv") Then
                 Meldung = MsgBox("Soll ein Abgleich mit den Daten auf dem mobilen Gerät erfolgen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Datenabgleich")
             End If
             If Dev.DeviceFileExists(mfdfolder & "\Outlister\outlister_events.csv") Then
-                ' 7 is the No result. Without a prompt nothing is imported, and the device files
-                ' stay for the next connection.
-                Meldung = 7
+                ' Without a prompt the answer is No: nothing is imported, and the device files stay
+                ' for the next connection.
+                Meldung = vbNo
                 If Dev.DeviceFileExists(mfdfolder & "\Outlister\outlister_events_new.csv") Or Dev.DeviceFileExists(mfdfolder & "\Outlister\outlister_events_delete.csv") Then
                     Meldung = MsgBox("Soll ein Abgleich mit den Daten auf dem mobilen Gerät(MFD) erfolgen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Datenabgleich")
                 End If
@@ -225,7 +225,7 @@ next_record:
                 End If
             End If
             If Dev.DeviceFileExists(sdfolder & "\Outlister\outlister_events.csv") Then
-                Meldung = 7
+                Meldung = vbNo
                 If Dev.DeviceFileExists(sdfolder & "\Outlister\outlister_events_new.csv") Or Dev.DeviceFileExists(sdfolder & "\Outlister\outlister_events_delete.csv") Then
                     Meldung = MsgBox("Soll ein Abgleich mit den Daten auf dem mobilen Gerät(SD) erfolgen?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Datenabgleich")
                 End If
