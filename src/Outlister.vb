@@ -83,8 +83,7 @@ Public Class Outlister
         listbox.Refresh()
         ' Outlister_Navi must exist under the program folder, or the writer throws. The file is
         ' overwritten in the system ANSI code page.
-        Dim sw As New System.IO.StreamWriter(sAppPath & "\Outlister_Navi\outlister_events.csv", False, System.Text.Encoding.Default)
-        Using (sw)
+        Using sw As New System.IO.StreamWriter(sAppPath & "\Outlister_Navi\outlister_events.csv", False, System.Text.Encoding.Default)
 
             Dim ol
             ' The filter bounds only the start of the range. The end is enforced by the Exit For
@@ -152,8 +151,7 @@ next_record:
         Dim olItems As Outlook.Items = olFolder.Items
         olItems.Sort("[LastName]")
         olItems.IncludeRecurrences = True
-        Dim sw As New System.IO.StreamWriter(sAppPath & "\Outlister_Navi\outlister_contacts.csv", False, System.Text.Encoding.Default)
-        Using (sw)
+        Using sw As New System.IO.StreamWriter(sAppPath & "\Outlister_Navi\outlister_contacts.csv", False, System.Text.Encoding.Default)
 
             Dim ol
             For Each ol In olItems
