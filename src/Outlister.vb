@@ -553,7 +553,7 @@ next_record:
     ''' <summary>
     ''' The layout choice applies only to the setup copy.
     ''' </summary>
-    Private Sub CheckBox5_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox5.CheckedChanged
+    Private Sub CheckBox5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox5.CheckedChanged
         If CheckBox5.Checked Then
             CheckBox6.Enabled = True
             CheckBox7.Enabled = True
