@@ -23,7 +23,7 @@ Public Class Outlister
         sAppPath = Application.StartupPath
 
         ' The default range runs from now to one year later.
-        dtPFrom.Value = DateAdd(DateInterval.Year, 0, Now)
+        dtPFrom.Value = Now
         dtPTo.Value = DateAdd(DateInterval.Year, 1, Now)
         CheckBox1.Checked = True
         CheckBox2.Checked = True
