@@ -344,7 +344,6 @@ next_record:
     End Sub
 
     Private Sub activesync_copy()
-        Dim theFiles As Object
         Dim theFolder As Object
         Dim fileSystem As Object
         Dim subFolder As Object
